@@ -1,0 +1,67 @@
+Public Class UpdateForm
+    Dim appname = Form1.appname
+    Dim rebrandsite = Form1.rebrandsite
+    Private Sub UpdateForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        Dim av As String = "0"
+        Dim cv As String = av
+        Dim dir = My.Application.Info.DirectoryPath
+        Label4.Visible = False
+        Me.Refresh()
+        If My.Computer.FileSystem.FileExists(dir + "/update/version.txt") Then
+            av = My.Computer.FileSystem.ReadAllText(dir + "/update/version.txt")
+            My.Computer.FileSystem.DeleteFile(dir + "/update/version.txt")
+        End If
+        Label2.Text = Label2.Text + av
+        Me.Refresh()
+        Try
+            My.Computer.Network.DownloadFile("http://www.channelupdates.example/update/version.txt", dir + "/update/version.txt")
+        Catch ex As Exception
+            Me.Text = ex.Message
+        End Try
+        If My.Computer.FileSystem.FileExists(dir + "/update/version.txt") Then
+            cv = My.Computer.FileSystem.ReadAllText(dir + "/update/version.txt")
+        Else
+            cv = av
+        End If
+        Label3.Text = Label3.Text + cv
+        Label1.Text = "Checking For Channel List Updates...Complete."
+        Me.Refresh()
+        If av <> cv Then
+            Label4.Left = Label1.Left + 10
+            Label4.Text = "Update Is Available...Downloading."
+            Label4.Visible = True
+            If My.Computer.FileSystem.FileExists(dir + "/TV.ini") Then
+                My.Computer.FileSystem.DeleteFile(dir + "/TV.ini")
+            End If
+            If My.Computer.FileSystem.FileExists(dir + "/Rad.ini") Then
+                My.Computer.FileSystem.DeleteFile(dir + "/Rad.ini")
+            End If
+            If My.Computer.FileSystem.FileExists(dir + "/Vid.ini") Then
+                My.Computer.FileSystem.DeleteFile(dir + "/Vid.ini")
+            End If
+            Me.Refresh()
+            Try
+                Label4.Text = Label4.Text + "."
+                Me.Refresh()
+                My.Computer.Network.DownloadFile("http://www.channelupdates.example/update/TV.ini", dir + "/TV.ini")
+                Label4.Text = Label4.Text + "."
+                Me.Refresh()
+                My.Computer.Network.DownloadFile("http://www.channelupdates.example/update/Rad.ini", dir + "/Rad.ini")
+                Label4.Text = Label4.Text + "."
+                Me.Refresh()
+                My.Computer.Network.DownloadFile("http://www.channelupdates.example/update/Vid.ini", dir + "/Vid.ini")
+                Label4.Text = Label4.Text + "Done."
+                Me.Refresh()
+            Catch ex As Exception
+                Me.Text = ex.Message
+            End Try
+        Else
+            Label4.Visible = True
+        End If
+        Me.Refresh()
+    End Sub
+
+    Private Sub UpdateForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+
+    End Sub
+End Class
