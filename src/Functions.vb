@@ -31,12 +31,13 @@ Public Module Functions
 
                 cn += 1
             Loop
+            valid = True
             FileClose(1)
         Catch e As Exception
+            FileClose(1)
             MsgBox("Error: " & e.Message & Chr(13))
         End Try
         Form1.Text = appname + " - " + pn
-        valid = True
         Return valid
     End Function
 End Module

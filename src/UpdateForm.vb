@@ -30,30 +30,34 @@ Public Class UpdateForm
             Label4.Left = Label1.Left + 10
             Label4.Text = "Update Is Available...Downloading."
             Label4.Visible = True
-            If My.Computer.FileSystem.FileExists(dir + "/TV.ini") Then
-                My.Computer.FileSystem.DeleteFile(dir + "/TV.ini")
+            If My.Computer.FileSystem.FileExists(dir + "/update/TV.ini") Then
+                My.Computer.FileSystem.DeleteFile(dir + "/update/TV.ini")
             End If
-            If My.Computer.FileSystem.FileExists(dir + "/Rad.ini") Then
-                My.Computer.FileSystem.DeleteFile(dir + "/Rad.ini")
+            If My.Computer.FileSystem.FileExists(dir + "/update/Rad.ini") Then
+                My.Computer.FileSystem.DeleteFile(dir + "/update/Rad.ini")
             End If
-            If My.Computer.FileSystem.FileExists(dir + "/Vid.ini") Then
-                My.Computer.FileSystem.DeleteFile(dir + "/Vid.ini")
+            If My.Computer.FileSystem.FileExists(dir + "/update/Vid.ini") Then
+                My.Computer.FileSystem.DeleteFile(dir + "/update/Vid.ini")
             End If
             Me.Refresh()
             Try
                 Label4.Text = Label4.Text + "."
                 Me.Refresh()
-                My.Computer.Network.DownloadFile("http://www.channelupdates.example/update/TV.ini", dir + "/TV.ini")
+                My.Computer.Network.DownloadFile("http://www.channelupdates.example/update/TV.ini", dir + "/update/TV.ini")
                 Label4.Text = Label4.Text + "."
                 Me.Refresh()
-                My.Computer.Network.DownloadFile("http://www.channelupdates.example/update/Rad.ini", dir + "/Rad.ini")
+                My.Computer.Network.DownloadFile("http://www.channelupdates.example/update/Rad.ini", dir + "/update/Rad.ini")
                 Label4.Text = Label4.Text + "."
                 Me.Refresh()
-                My.Computer.Network.DownloadFile("http://www.channelupdates.example/update/Vid.ini", dir + "/Vid.ini")
+                My.Computer.Network.DownloadFile("http://www.channelupdates.example/update/Vid.ini", dir + "/update/Vid.ini")
+                My.Computer.FileSystem.MoveFile(dir + "/update/TV.ini", dir + "/TV.ini", True)
+                My.Computer.FileSystem.MoveFile(dir + "/update/Rad.ini", dir + "/Rad.ini", True)
+                My.Computer.FileSystem.MoveFile(dir + "/update/Vid.ini", dir + "/Vid.ini", True)
                 Label4.Text = Label4.Text + "Done."
                 Me.Refresh()
             Catch ex As Exception
                 Me.Text = ex.Message
+                My.Computer.FileSystem.WriteAllText(dir + "/update/version.txt", av, False)
             End Try
         Else
             Label4.Visible = True

@@ -50,4 +50,29 @@ Public Class ChannelListTests
         Assert.Equal("One", tree.Nodes(1).Nodes(0).Text)
         Assert.Equal("http://one.example/", tree.Nodes(1).Nodes(0).Tag)
     End Sub
+
+    <Fact>
+    Public Sub ListAfterATruncatedOneStillOpens()
+        Dim file = Path.GetTempFileName()
+        IO.File.WriteAllText(file, "[cut]" & vbLf & "News" & vbLf & "2" & vbLf & "One" & vbLf & "http://one.example/" & vbLf)
+        Dim boxes = 0
+        Dim onIdle As EventHandler = Sub()
+                                         For Each box In Windows.Forms.Application.OpenForms.OfType(Of Windows.Forms.Form)().Where(Function(w) TypeOf w IsNot Global.brinera.Form1).ToList()
+                                             boxes += 1
+                                             box.Close()
+                                         Next
+                                     End Sub
+        AddHandler Windows.Forms.Application.Idle, onIdle
+        Dim f = Global.brinera.My.MyProject.Forms.Form1
+        Try
+            Global.brinera.FillTree(file)
+            f.TVToolStripMenuItem.PerformClick()
+        Finally
+            RemoveHandler Windows.Forms.Application.Idle, onIdle
+            IO.File.Delete(file)
+        End Try
+        Assert.Equal(1, boxes)
+        Assert.Equal("brinera - Tv Channels", f.Text)
+        Assert.Equal(3, f.TreeView1.Nodes.Count)
+    End Sub
 End Class

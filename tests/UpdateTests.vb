@@ -49,6 +49,21 @@ Public Class UpdateTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub FailedListDownloadKeepsTheListsAndTheVersion()
+        Dim missing = Path.Combine(site, "update", "Rad.ini")
+        File.Move(missing, missing & ".away")
+        Try
+            ShowUpdate("1").Dispose()
+        Finally
+            File.Move(missing & ".away", missing)
+        End Try
+        Assert.Equal("1", File.ReadAllText(Path.Combine(dir, "update/version.txt")))
+        For Each n In lists
+            Assert.Equal(saved(n), File.ReadAllText(Path.Combine(dir, n)))
+        Next
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each n In saved.Keys
             File.WriteAllText(Path.Combine(dir, n), saved(n))
