@@ -2,16 +2,16 @@ Public Class UpdateForm
     Dim appname = Form1.appname
     Dim rebrandsite = Form1.rebrandsite
     Private Sub UpdateForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
-        Dim av As String = "0"
-        Dim cv As String = av
+        Dim currentversion As String = "0"
+        Dim availableversion As String = currentversion
         Dim dir = My.Application.Info.DirectoryPath
         Label4.Visible = False
         Me.Refresh()
         If My.Computer.FileSystem.FileExists(dir + "/update/version.txt") Then
-            av = My.Computer.FileSystem.ReadAllText(dir + "/update/version.txt")
+            currentversion = My.Computer.FileSystem.ReadAllText(dir + "/update/version.txt")
             My.Computer.FileSystem.DeleteFile(dir + "/update/version.txt")
         End If
-        Label2.Text = Label2.Text + av
+        Label2.Text = Label2.Text + currentversion
         Me.Refresh()
         Try
             My.Computer.Network.DownloadFile("http://www.channelupdates.example/update/version.txt", dir + "/update/version.txt")
@@ -19,14 +19,14 @@ Public Class UpdateForm
             Me.Text = ex.Message
         End Try
         If My.Computer.FileSystem.FileExists(dir + "/update/version.txt") Then
-            cv = My.Computer.FileSystem.ReadAllText(dir + "/update/version.txt")
+            availableversion = My.Computer.FileSystem.ReadAllText(dir + "/update/version.txt")
         Else
-            cv = av
+            availableversion = currentversion
         End If
-        Label3.Text = Label3.Text + cv
+        Label3.Text = Label3.Text + availableversion
         Label1.Text = "Checking For Channel List Updates...Complete."
         Me.Refresh()
-        If av <> cv Then
+        If currentversion <> availableversion Then
             Label4.Left = Label1.Left + 10
             Label4.Text = "Update Is Available...Downloading."
             Label4.Visible = True
@@ -57,7 +57,7 @@ Public Class UpdateForm
                 Me.Refresh()
             Catch ex As Exception
                 Me.Text = ex.Message
-                My.Computer.FileSystem.WriteAllText(dir + "/update/version.txt", av, False)
+                My.Computer.FileSystem.WriteAllText(dir + "/update/version.txt", currentversion, False)
             End Try
         Else
             Label4.Visible = True
