@@ -1,10 +1,10 @@
 Public Module Functions
     Dim appname = Form1.appname
     Function FillTree(ByVal file As String)
-        Dim line, une As String
-        Dim wu, i, cn As Integer
+        Dim line, value As String
+        Dim count, i, cn As Integer
         Dim pn As String
-        Dim lne As String
+        Dim channel As String
         Dim valid As Boolean = False
         pn = ""
         Form1.TreeView1.Nodes.Clear()
@@ -17,15 +17,15 @@ Public Module Functions
 
             Do While EOF(1) <> True
                 line = LineInput(1)
-                une = LineInput(1)
+                value = LineInput(1)
                 Form1.TreeView1.Nodes.Add(line)
                 i = 1
-                wu = Val(une)
+                count = Val(value)
 
-                Do While i <= wu
-                    lne = LineInput(1)
-                    une = LineInput(1)
-                    Form1.TreeView1.Nodes(cn).Nodes.Add(lne).Tag = une
+                Do While i <= count
+                    channel = LineInput(1)
+                    value = LineInput(1)
+                    Form1.TreeView1.Nodes(cn).Nodes.Add(channel).Tag = value
                     i += 1
                 Loop
 
